@@ -1,0 +1,3 @@
+Public Class myListBox
+    Inherits ListBox
+End Class
