@@ -1,7 +1,4 @@
 ' Drives the Quotations dialog as the example shows it, with the feed stand-in of stubs/ as proxy.
-Imports System.IO
-Imports System.Net
-Imports qotd
 
 Public Class QuotationsTests
     Private Shared ReadOnly Qotd As String() = {"First quote - Author One", "Second quote - Author Two"}
