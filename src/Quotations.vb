@@ -32,6 +32,8 @@ Public Class Quotations
     End Sub
 
     Private Sub ListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' A double-click with no item selected leaves the dialog open.
+        If chkQuotes.SelectedItem Is Nothing Then Exit Sub
         Me.strHTML = chkQuotes.SelectedItem.ToString
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
@@ -107,6 +109,8 @@ nextl:
         Catch ex As Exception
             ' Items added before the failure stay in the list.
             MsgBox("Unable to get Quotations from the website", MsgBoxStyle.Critical)
+        Finally
+            reader.Close()
         End Try
 
     End Sub
@@ -159,6 +163,8 @@ nextl:
 
         Catch ex As Exception
             MsgBox("Unable to get Quotations from the website", MsgBoxStyle.Critical)
+        Finally
+            reader.Close()
         End Try
 
     End Sub

@@ -8,9 +8,6 @@ Public Class QuotationsTests
 
     Public Sub New()
         WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", FeedsPort)
-        ' Under the test host Mono can keep a feed's connection busy after the dialog has read it;
-        ' with the default limit of two, a later test would wait for one until the request times out.
-        ServicePointManager.DefaultConnectionLimit = 100
     End Sub
 
     Private Shared Function FreePort() As Integer
@@ -107,11 +104,19 @@ Public Class QuotationsTests
     End Sub
 
     <Fact>
-    Public Sub Double_click_and_Ok_hand_back_the_selected_item()
+    Public Sub Double_click_and_Ok_hand_back_the_selected_item_and_double_click_on_none_keeps_the_dialog_open()
+        Dim doubleClick = GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim doubleClicked = Run(Sub(d)
                                     List(d).SelectedIndex = 1
-                                    GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(List(d), {EventArgs.Empty})
+                                    doubleClick.Invoke(List(d), {EventArgs.Empty})
                                 End Sub)
+        Dim onNone = DialogResult.Abort
+        Run(Sub(d)
+                doubleClick.Invoke(List(d), {EventArgs.Empty})
+                onNone = d.DialogResult
+                Click(d, "btnCancel")
+            End Sub)
+        Assert.Equal(DialogResult.None, onNone)
         Dim okClicked = Run(Sub(d)
                                 List(d).SelectedIndex = 1
                                 Click(d, "btnOk")
