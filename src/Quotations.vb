@@ -1,6 +1,6 @@
 Public Class Quotations
     Public strHTML As String
-    Private chkQuotes As myListBox
+    Private lstQuotes As myListBox
 
     Private Sub Quotations_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.Escape Then
@@ -11,10 +11,10 @@ Public Class Quotations
     Private Sub Quotations_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Load builds the list and fetches only the Qotd feed once, matching chkQotd's default
         ' Checked state.
-        If chkQuotes Is Nothing Then
-            chkQuotes = New myListBox
+        If lstQuotes Is Nothing Then
+            lstQuotes = New myListBox
 
-            With chkQuotes
+            With lstQuotes
                 .Visible = True
                 .Dock = DockStyle.Top
                 .Height = 350
@@ -24,7 +24,7 @@ Public Class Quotations
                 AddHandler .DoubleClick, AddressOf ListBox_SelectedIndexChanged
             End With
 
-            Me.Controls.Add(chkQuotes)
+            Me.Controls.Add(lstQuotes)
 
             GetPageAsXMLFromQuotationspage("http://www.quotationspage.com/data/qotd.rss")
 
@@ -33,8 +33,8 @@ Public Class Quotations
 
     Private Sub ListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' A double-click with no item selected leaves the dialog open.
-        If chkQuotes.SelectedItem Is Nothing Then Exit Sub
-        Me.strHTML = chkQuotes.SelectedItem.ToString
+        If lstQuotes.SelectedItem Is Nothing Then Exit Sub
+        Me.strHTML = lstQuotes.SelectedItem.ToString
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
@@ -90,7 +90,7 @@ Public Class Quotations
                         ' strQuote still holds the last text at this depth that did not start with
                         ' a quotation mark, so the entry reads as quote, " - ", then that text.
                         strQuote = strQuoteNew + " - " + strQuote
-                        chkQuotes.Items.Add(strQuote)
+                        lstQuotes.Items.Add(strQuote)
                         ' Skips the next 12 nodes after each item, which depends on the feed
                         ' keeping a fixed layout.
                         For i = 1 To 12
@@ -149,7 +149,7 @@ nextl:
                 strQuote = strQuote.Replace("""", "")
                 ' Drops empty and whitespace-only nodes.
                 If strQuote.Trim.Length > 1 Then
-                    chkQuotes.Items.Add(strQuote)
+                    lstQuotes.Items.Add(strQuote)
                 End If
 
                 i = i + 1
@@ -170,10 +170,10 @@ nextl:
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        If chkQuotes.SelectedItems.Count = 0 Then
+        If lstQuotes.SelectedItems.Count = 0 Then
             Call btnRandom_Click(sender, e)
         Else
-            strHTML = chkQuotes.SelectedItem.ToString
+            strHTML = lstQuotes.SelectedItem.ToString
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
 
@@ -190,13 +190,13 @@ nextl:
         Dim Count As Integer
         Try
 
-            Count = chkQuotes.Items.Count
+            Count = lstQuotes.Items.Count
             ' With an empty list, DialogResult is left unset, so the dialog stays open.
             If Count <= 0 Then Exit Sub
             Randomize()
             results = rndGen.Next(0, Count)
-            chkQuotes.SelectedIndex = results
-            strHTML = chkQuotes.SelectedItem.ToString
+            lstQuotes.SelectedIndex = results
+            strHTML = lstQuotes.SelectedItem.ToString
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
 
@@ -207,7 +207,7 @@ nextl:
         Me.Cursor = Cursors.WaitCursor
         ' Clearing first stops reloaded feeds from duplicating entries. With both boxes checked,
         ' Qotd items come first.
-        chkQuotes.Items.Clear()
+        lstQuotes.Items.Clear()
         If chkQotd.Checked Then
             GetPageAsXMLFromQuotationspage("http://www.quotationspage.com/data/qotd.rss")
         End If
