@@ -21,7 +21,7 @@ Public Class Quotations
                 .HorizontalScrollbar = False
                 .Font = New Font("Microsoft Sans Serif", 10, FontStyle.Bold)
 
-                AddHandler .DoubleClick, AddressOf ListBox_SelectedIndexChanged
+                AddHandler .DoubleClick, AddressOf lstQuotes_DoubleClick
             End With
 
             Me.Controls.Add(lstQuotes)
@@ -31,7 +31,7 @@ Public Class Quotations
         End If
     End Sub
 
-    Private Sub ListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lstQuotes_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' A double-click with no item selected leaves the dialog open.
         If lstQuotes.SelectedItem Is Nothing Then Exit Sub
         Me.strHTML = lstQuotes.SelectedItem.ToString
