@@ -115,7 +115,7 @@ nextl:
 
     End Sub
 
-    Private Sub GetPageAsXMLFromAllGreateQuotes(ByVal address As String)
+    Private Sub GetPageAsXMLFromAllGreatQuotes(ByVal address As String)
 
         Dim reader As New System.Xml.XmlTextReader(address)
         Dim strQuote As String = String.Empty
@@ -212,7 +212,7 @@ nextl:
             GetPageAsXMLFromQuotationspage("http://www.quotationspage.com/data/qotd.rss")
         End If
         If chkAllGreatQuotes.Checked Then
-            GetPageAsXMLFromAllGreateQuotes("http://feeds.feedburner.com/AllGreatQuotes")
+            GetPageAsXMLFromAllGreatQuotes("http://feeds.feedburner.com/AllGreatQuotes")
         End If
         Me.Cursor = Cursors.Default
 
