@@ -80,7 +80,7 @@ Public Class Quotations
                 If reader.Depth = 3 Or reader.Depth = 4 Then
                     If reader.Value.StartsWith("""") Then
                         'ITEM
-                        strQuoteNew = reader.Value.ToString
+                        strQuoteNew = reader.Value
 
                         ' Skips the leading quotation mark and stops 3 characters short of the
                         ' link markup. For example, if "<p><a href" is at index 20, the length is
@@ -97,7 +97,7 @@ Public Class Quotations
                             reader.Read()
                         Next
                     Else
-                        strQuote = reader.Value.ToString
+                        strQuote = reader.Value
                     End If
 
 
@@ -119,10 +119,7 @@ nextl:
 
         Dim reader As New System.Xml.XmlTextReader(address)
         Dim strQuote As String = String.Empty
-        Dim strQuoteNew As String = String.Empty
-        Dim i, y As Integer
-        Dim strValue As String = String.Empty
-        Dim strValueNew As String = String.Empty
+        Dim y As Integer
         reader.WhitespaceHandling = System.Xml.WhitespaceHandling.Significant
         reader.XmlResolver = Nothing
 
@@ -140,19 +137,14 @@ nextl:
 
             Loop
 
-            i = 0
             Do While reader.Read()
 
-                strValue = reader.Value.ToString
-
-                strQuote = strValue.Replace("--", "-")
+                strQuote = reader.Value.Replace("--", "-")
                 strQuote = strQuote.Replace("""", "")
                 ' Drops empty and whitespace-only nodes.
                 If strQuote.Trim.Length > 1 Then
                     lstQuotes.Items.Add(strQuote)
                 End If
-
-                i = i + 1
 
                 ' Thirteen nodes are skipped after each value, whether or not it was added.
                 For y = 1 To 13
@@ -186,7 +178,6 @@ nextl:
 
     Private Sub btnRandom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRandom.Click
         Dim rndGen As New Random
-        Dim results As Integer
         Dim Count As Integer
         Try
 
@@ -194,8 +185,7 @@ nextl:
             ' With an empty list, DialogResult is left unset, so the dialog stays open.
             If Count <= 0 Then Exit Sub
             Randomize()
-            results = rndGen.Next(0, Count)
-            lstQuotes.SelectedIndex = results
+            lstQuotes.SelectedIndex = rndGen.Next(0, Count)
             strHTML = lstQuotes.SelectedItem.ToString
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
